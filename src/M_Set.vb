@@ -20,7 +20,7 @@ Module M_Set
     Public WebSoTxt(10) As String
     Public UrlTimeOUT As Integer = 10
     Public DieUrlTreatWay As Integer = 1
-    Public WebAgentStr() As String = System.IO.File.ReadAllLines("E:\VBAPP\ObsaLio\ObsaLio\agent.txt", System.Text.Encoding.Default)
+    Public WebAgentStr() As String = System.IO.File.ReadAllLines(Application.StartupPath & "\agent.txt", System.Text.Encoding.Default)
 
     Public Function CreatSetXML() As Boolean
         Try
