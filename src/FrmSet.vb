@@ -74,7 +74,7 @@ Public Class FrmSet
     End Sub
 
     Private Sub ToolStripButton2_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButton2.Click
-
+        FrmTxt.Show()
     End Sub
 
 
