@@ -121,6 +121,11 @@ Public Class FrmMain
         End Try
     End Sub
     Private Sub FrmMain_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
+        ' ADLoad names the application, which M_Set's settings path is built from, so the settings
+        ' are loaded before the command line applies its engine mask.
+        WebSoRes.ScriptErrorsSuppressed = True
+        AQ_APPset.ADLoad(sender, e) : ReSi()
+        M_Set.LoadSetXML()
         ' UBound is one less than the count of processes with this name, so Co > 0 means another
         ' copy is already running.
         Dim Co As Integer = Int(UBound(Process.GetProcessesByName(Process.GetCurrentProcess().ProcessName)))
@@ -163,10 +168,6 @@ Public Class FrmMain
             End If
         End If
 
-        WebSoRes.ScriptErrorsSuppressed = True
-        AQ_APPset.ADLoad(sender, e) : ReSi()
-        M_Set.LoadSetXML()
-
         TS2.Text = ""
         ' Other launches find this window by this title.
         Me.Text = AQ_GSoHtm.FrmMainName
@@ -184,13 +185,14 @@ Public Class FrmMain
         SetCk(TxtCheck.Text)
     End Sub
     ''' <summary>
-    ''' Each character drives one engine checkbox. "1" and "0" convert to True and False, and any
-    ''' other character throws. Text longer than SelCk also throws.
+    ''' Each character drives one engine, its setting and its checkbox. "1" and "0" convert to True
+    ''' and False, and any other character throws. Text longer than WebSArr also throws.
     ''' </summary>
     Sub SetCk(ByVal Txt As String)
         Dim ArrX As Char() = Txt.ToCharArray
         For i As Integer = 0 To ArrX.Length - 1
             M_Set.SelCk(i).Checked = ArrX(i).ToString
+            M_Set.WebSoSet(i) = M_Set.SelCk(i).Checked
         Next
 
     End Sub
