@@ -88,6 +88,7 @@ Public Class FrmMain
         ' Only a changed keyword reloads and clears the results page. The same keyword appends a
         ' new batch under a divider.
         If M_Set.WebSoTxt.Last <> TSoTxt.Text Then
+            Array.Clear(M_Set.WebPdI, 0, M_Set.WebPdI.Length)
             M_Set.WebSoTxt(M_Set.WebSoTxt.Length - 1) = TSoTxt.Text
             For i As Integer = 0 To M_Set.WebSoTxt.Length() - 2
                 M_Set.WebSoTxt(i) = M_Set.WebSoTxt(i + 1)
