@@ -4,7 +4,7 @@
 set -e
 cd "$(dirname "$0")" && mkdir -p certs && cd certs
 if [ ! -f ca.pem ] || [ ! -f ca.key ]; then
-  openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj "/CN=Stub Test CA" -keyout ca.key -out ca.pem \
+  openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj "/CN=ObsaLio stub test CA $(date +%s%N)" -keyout ca.key -out ca.pem \
     -addext "basicConstraints=critical,CA:TRUE" -addext "keyUsage=critical,keyCertSign,cRLSign"
   rm -f server.pfx
 fi
