@@ -82,8 +82,8 @@ Module Ui
     Function Hits(ByVal lines As String()) As List(Of String())
         Dim res As New List(Of String())
         For Each l In lines
-            Dim m = Text.RegularExpressions.Regex.Match(l, "AddSoRes\(""([^""]*)"",""([^""]*)"",""[^""]*"",""([^""]*)""")
-            If m.Success Then res.Add({m.Groups(2).Value, m.Groups(3).Value, m.Groups(1).Value})
+            Dim m = Text.RegularExpressions.Regex.Match(l, "AddSoRes\(""[^""]*"",""([^""]*)"",""[^""]*"",""([^""]*)""")
+            If m.Success Then res.Add({m.Groups(1).Value, m.Groups(2).Value})
         Next
         Return res
     End Function
