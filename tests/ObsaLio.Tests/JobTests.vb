@@ -1,4 +1,3 @@
-Imports System.Text.RegularExpressions
 Imports System.Web
 ''' <summary>One test a job, through the program's own forms.</summary>
 Public Class JobTests
