@@ -50,6 +50,14 @@ Namespace Mono.WebKit
             Go(url)
         End Sub
 
+        Sub Reload() Implements INavigation.Reload
+            Go(Url)
+        End Sub
+
+        Sub Reload(o As ReloadOption) Implements INavigation.Reload
+            Go(Url)
+        End Sub
+
         Function InvokeScript(script As String) As String Implements IDocument.InvokeScript
             Console.WriteLine(script)
             Console.Out.Flush()
@@ -69,12 +77,11 @@ Namespace Mono.WebKit
         Event SecurityChanged As SecurityChangedEventHandler Implements IWebBrowser.SecurityChanged
         Event StatusChanged As StatusChangedEventHandler Implements IWebBrowser.StatusChanged
 
-        Sub None() Implements IWebBrowser.Activate, IWebBrowser.Deactivate, IWebBrowser.FocusOut, IWebBrowser.Shutdown, INavigation.Home, INavigation.Reload, INavigation.Stop : End Sub
+        Sub None() Implements IWebBrowser.Activate, IWebBrowser.Deactivate, IWebBrowser.FocusOut, IWebBrowser.Shutdown, INavigation.Home, INavigation.Stop : End Sub
         Sub None(s As String) Implements IWebBrowser.ExecuteScript, IWebBrowser.Render, IDocument.Write, INode.FireEvent : End Sub
         Sub None(html As String, uri As String, type As String) Implements IWebBrowser.Render : End Sub
         Sub None(data As Byte()) Implements IWebBrowser.Render : End Sub
         Sub None(focus As FocusOption) Implements IWebBrowser.FocusIn : End Sub
-        Sub None(o As ReloadOption) Implements INavigation.Reload : End Sub
         Sub None(i As Integer) Implements INavigation.Go : End Sub
         Sub None(i As Integer, j As Integer) Implements IWebBrowser.Resize : End Sub
         Sub None(i As Integer, relative As Boolean) Implements INavigation.Go : End Sub
