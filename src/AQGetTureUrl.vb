@@ -191,24 +191,24 @@ Public Class AQGetTureUrl
 
         Select Case WebSS
             Case "baidu"
-                ' Page offsets differ per engine. For PageI 2, baidu gets pn=20 and bing or yahoo
-                ' get 21. S360 and sogou pass PageI as is, and google gets start=10*(PageI-1), so
-                ' page 1 starts at 0.
-                T_Url = "http://www.baidu.com/s?wd=" & Keywords & "&pn=" & (PageI * 10)
+                ' Page offsets differ per engine. For PageI 2, baidu gets pn=10 and bing or yahoo
+                ' get 11. S360, sogou and search pass PageI as is, and google gets
+                ' start=10*(PageI-1), so page 1 starts at 0.
+                T_Url = "http://www.baidu.com/s?wd=" & Keywords & "&pn=" & ((PageI - 1) * 10)
                 ' Alternative branches reuse the group name info, so whichever snippet block is
                 ' present fills it.
                 From = "<h3 class=""t[^>]*?><a[^>]*?[\s\S]*?href[\s\S]*?(['""])(?<url>[\s\S]*?)(['""])[^>]*>(?<text>(?:(?!</?a\b).)*)</a></h3>[\s\S]*?(<div class=""c-abstract[^>]*?>(?<info>[\s\S]*?)</div>|<i class=""c-text-info c-text c-gap-right-small"">(?<info>[\s\S]*?)<div class=""c-tools"")"
             Case "bing"
-                T_Url = "https://www.bing.com/search?q=" & Keywords & "&first=" & (PageI * 10 + 1)
+                T_Url = "https://www.bing.com/search?q=" & Keywords & "&first=" & ((PageI - 1) * 10 + 1)
                 From = "<h2><a target=""_blank"" href=(['""]?)(?<url>[^'""\s>]+)\1[^>]*>(?<text>(?:(?!</?a\b).)*)</a></h2>[\s\S]*?class=""b_caption""><p>(?<info>[\s\S]*?)</p>"
             Case "bingen"
-                T_Url = "https://www.bing.com/search?q=" & Keywords & "&first=" & (PageI * 10 + 1) & "&ensearch=1"
+                T_Url = "https://www.bing.com/search?q=" & Keywords & "&first=" & ((PageI - 1) * 10 + 1) & "&ensearch=1"
                 From = "<h2><a target=""_blank"" href=(['""]?)(?<url>[^'""\s>]+)\1[^>]*>(?<text>(?:(?!</?a\b).)*)</a></h2>[\s\S]*?<p>(?<info>[\s\S]*?)</p>"
             Case "search"
-                T_Url = "https://www.search.com/web?q=" & Keywords & "&page=" & (PageI * 10 + 1)
+                T_Url = "https://www.search.com/web?q=" & Keywords & "&page=" & PageI
                 From = "<h3 class=""[^<]*?<a[^>]*?href=(['""]?)(?<url>[^'""\s>]+)\1[^>]*>(?<text>(?:(?!</?a\b).)*)</a></h3>[\s\S]*?<p class=""web-result-description "">(?<info>[\s\S]*?)</div>"
             Case "yahoo"
-                T_Url = "https://search.yahoo.com/search?p=" & Keywords & "&b=" & (PageI * 10 + 1)
+                T_Url = "https://search.yahoo.com/search?p=" & Keywords & "&b=" & ((PageI - 1) * 10 + 1)
                 From = "<h3 class=""[^<]*?<a[^>]*?href=(['""]?)(?<url>[^'""\s>]+)\1[^>]*>(?<text>(?:(?!</?a\b).)*)</a></h3>[\s\S]*?<p class=""lh-16""[^>]*?>(?<info>[\s\S]*?)</p>"
             Case "S360"
                 T_Url = "https://www.so.com/s?q=" & Keywords & "&pn=" & PageI

@@ -149,8 +149,8 @@ Module Stub
             Case "www.bing.com/search" ' first: 1-based index
                 k = q("q") : n = Val(q("first")) - 1
                 f = "<h2><a target=""_blank"" href=""{2}"">{0}</a></h2><div class=""b_caption""><p>{1}</p></div>"
-            Case "www.search.com/web" ' page: 1-based index
-                k = q("q") : n = Val(q("page")) - 1
+            Case "www.search.com/web" ' page: page number from 1
+                k = q("q") : n = (Val(q("page")) - 1) * 10
                 f = "<div><h3 class=""web-result-title""><a href=""https://www.search.com/click?surl={3}&pingUrl=X"">{0}</a></h3><p class=""web-result-description "">{1}</p></div>"
             Case "search.yahoo.com/search" ' b: 1-based index
                 k = q("p") : n = Val(q("b")) - 1

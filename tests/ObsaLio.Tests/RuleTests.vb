@@ -8,8 +8,10 @@ Public Class RuleTests
     <InlineData("bingen")> <InlineData("yahoo")> <InlineData("search")>
     Sub Engine_PageParsesAndEachLinkUnwrapsToItsRealAddress(ByVal engine As String)
         Dim T As New AQGetTureUrl
-        Dim urls = T.GetSoUrlList(engine, "web", 2, "[url]")
+        Dim urls = T.GetSoUrlList(engine, "web", 1, "[url]")
         Assert.Equal(10, urls.Count)
+        ' Page 1 begins with the first hit.
+        Assert.Equal("http://docs.example/web/intro", T.GetRealUrl(engine, T.FillUrl(engine, urls(0))))
         For Each u As String In urls
             Assert.Matches("^http://(docs|news|blog|shop)\.example/\S+$", T.GetRealUrl(engine, T.FillUrl(engine, u)))
         Next
