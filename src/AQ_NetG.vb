@@ -40,12 +40,12 @@ Module AQ_NetG
             Dim myResponse As Net.HttpWebResponse = CType(myRequest.GetResponse(), Net.HttpWebResponse)
             Application.DoEvents()
             ' The charset in the Content-Type header overrides the Code argument. For "text/html;
-            ' charset=gbk", Code becomes "gbk", which is everything after "charset=".
+            ' charset=gbk", Code becomes "gbk": what follows "charset=" up to a ';', without quotes.
             Dim htmlCode As String = myResponse.Headers("content-type") '得到当前网页的charset，有的网站可能不规范啊
             If htmlCode IsNot Nothing Then
                 Dim i As Integer = htmlCode.IndexOf("charset=")
                 If i <> -1 Then
-                    Code = htmlCode.Substring(i + 8)
+                    Code = htmlCode.Substring(i + 8).Split(";")(0).Trim(""""c, " "c)
                 End If
             End If
             Dim myReader As IO.StreamReader
@@ -125,6 +125,7 @@ Module AQ_NetG
             Loop
 
         Catch ex As IOException
+            response.Close()
             Return "错误:" & ex.Message
         End Try
 
@@ -142,13 +143,15 @@ Module AQ_NetG
                 Dim d As Integer = -1
                 If i <> -1 Then '说明meta中有charset
                     d = Thecode.IndexOf("""", i)
+                    ' A quote right after '=' opens the value, so the next one closes it.
+                    If d = i + 8 Then d = Thecode.IndexOf("""", d + 1)
                     If d <> -1 Then '说明charset=后面有双引号，如charset="gb2312"
-                        ' k includes the closing quote, which TrimEnd then strips along with '>'.
-                        ' For charset="gb2312", j points after '=' and the substring "gb2312""
-                        ' becomes gb2312.
+                        ' k includes the closing quote, which Trim then strips along with '>' and
+                        ' an opening quote. For charset="gb2312", j points after '=' and the
+                        ' substring "gb2312" becomes gb2312.
                         Dim j As Integer = i + 8, k As Integer = d - j + 1
                         Ncharset = Thecode.Substring(j, k)
-                        Ncharset = Ncharset.TrimEnd(Chr(62), Chr(34))
+                        Ncharset = Ncharset.Trim(Chr(62), Chr(34))
                     End If
                 Else '说明meta中无charset，默认为gb2312
                     ' With charset= present but no following quote, Ncharset stays Nothing and
@@ -210,6 +213,7 @@ Module AQ_NetG
         Dim myReader As IO.StreamReader
         myReader = New IO.StreamReader(myResponse.GetResponseStream())
         strHtml = myReader.ReadToEnd()
+        myReader.Close()
         Return strHtml
     End Function
 
@@ -272,8 +276,11 @@ Module AQ_NetG
             End If
 
         Else
-            ' An unrecognised charset name throws from GetEncoding, and it is not caught here.
-            strHtml = System.Text.Encoding.GetEncoding(charset).GetString(byteData)
+            ' An unrecognised charset name keeps the UTF-8 text decoded above.
+            Try
+                strHtml = System.Text.Encoding.GetEncoding(charset).GetString(byteData)
+            Catch ex As Exception
+            End Try
 
         End If
         Debug.Print(charset)
@@ -285,6 +292,7 @@ Module AQ_NetG
             GetWebCode = "<title>no thing found</title>"
         End If
         request = Nothing
+        myresponse.Close()
         myresponse = Nothing
     End Function
 
@@ -395,6 +403,7 @@ Module AQ_NetG
                     If resp.StatusCode = HttpStatusCode.OK Then
                         Result = True
                     End If
+                    resp.Close()
                 Catch ex As Exception
                     Result = False
                 End Try
@@ -414,6 +423,7 @@ Module AQ_NetG
                     If HttpStatusCode.OK = response.StatusCode Then
                         result2 = True
                     End If
+                    response.Close()
                 Catch ex As WebException
                     Try
                         ' Any HTTP error status except 404 still counts as reachable.
