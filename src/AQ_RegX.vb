@@ -132,8 +132,8 @@ Module AQ_RegX
 
         ' Style and script blocks go before the generic tag pass, otherwise their content would
         ' remain as text.
-        htmlStr = Regex.Replace(htmlStr, regex1, "") '删除style
-        htmlStr = Regex.Replace(htmlStr, regex2, "") '删除script
+        htmlStr = Regex.Replace(htmlStr, regex1, "", RegexOptions.IgnoreCase) '删除style
+        htmlStr = Regex.Replace(htmlStr, regex2, "", RegexOptions.IgnoreCase) '删除script
         htmlStr = Regex.Replace(htmlStr, regex3, "") '删除html
         ' Carriage returns are kept, and HTML entities are not decoded.
         htmlStr = Regex.Replace(htmlStr, "\t|\n", "") '删除制表符
