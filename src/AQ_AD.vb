@@ -29,7 +29,7 @@ Module AQ_AD
     ''' Evaluated when the module is first used. CheckAdServer replaces it with the address from the
     ''' data file.
     ''' </summary>
-    Public Url_tj As String = "http://stats.example/appset/index.html?a=app&v=1.0u=" & GetMacAdd() & "&t=" & CreatRanS(4) '推荐参数
+    Public Url_tj As String = "http://stats.example/appset/index.html?a=app&v=1.0&u=" & GetMacAdd() & "&t=" & CreatRanS(4) '推荐参数
     Public AdFreshT As Integer = 0    '下次更新时间
     Public Url_base As String = ""    'AppSet数据文件
 
@@ -69,7 +69,8 @@ Module AQ_AD
 
             '读远程数据文件
             Dim AppsetXMLx = GetUrlTxt(AppSetUrl, "utf-8")
-            NeedUp = ReadAppV3(AppsetXMLx, "needup")
+            ' A missing needup or ad_show node reads as False.
+            Boolean.TryParse(ReadAppV3(AppsetXMLx, "needup"), NeedUp)
             Url_base = ReadAppV3(AppsetXMLx, "url_base")
             Url_update = AddBaseUrl(ReadAppV3(AppsetXMLx, "url_update"), Url_base)
             If NeedUp Then
@@ -85,8 +86,8 @@ Module AQ_AD
             Url_help = AddBaseUrl(ReadAppV3(AppsetXMLx, "url_help"), Url_base)
             Url_ad = AddBaseUrl(ReadAppV3(AppsetXMLx, "url_ad"), Url_base)
             Url_ad_txt = GetUrlTxt(Url_ad, "utf-8")
-            Url_tj = ReadAppV3(AppsetXMLx, "url_tj") & "?a=" & AppName & "&v=" & AppVer & "u=" & GetMacAdd() & "&t=" & CreatRanS(4)
-            Ad_show = ReadAppV3(AppsetXMLx, "ad_show")
+            Url_tj = ReadAppV3(AppsetXMLx, "url_tj") & "?a=" & AppName & "&v=" & AppVer & "&u=" & GetMacAdd() & "&t=" & CreatRanS(4)
+            Boolean.TryParse(ReadAppV3(AppsetXMLx, "ad_show"), Ad_show)
             ' ad_fresh is given in minutes and stored in milliseconds, so a value of 2 becomes 2 *
             ' 1000 * 60 = 120000. A missing or non-numeric value throws here.
             Ad_fresh = CInt(ReadAppV3(AppsetXMLx, "ad_fresh")) * 1000 * 60

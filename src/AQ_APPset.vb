@@ -69,12 +69,16 @@ Module AQ_APPset
 
             tmpFrm.Text = AQ_AD.GetRandLine(AQ_AD.Url_title_txt, "T")
 
-            AddHandler tmpFrm.adt0.Click, New System.EventHandler(AddressOf AQ_AD.ADAction)
-            AddHandler tmpFrm.adt1.Click, New System.EventHandler(AddressOf AQ_AD.ADAction)
-            AddHandler tmpFrm.adt2.Click, New System.EventHandler(AddressOf AQ_AD.ADAction)
-            AddHandler tmpFrm.adt3.Click, New System.EventHandler(AddressOf AQ_AD.ADAction)
+            ' The click handlers go on at the first fill only, before TAdFresh runs: its ticks
+            ' call this again.
+            If Not TAdFresh.Enabled Then
+                AddHandler tmpFrm.adt0.Click, New System.EventHandler(AddressOf AQ_AD.ADAction)
+                AddHandler tmpFrm.adt1.Click, New System.EventHandler(AddressOf AQ_AD.ADAction)
+                AddHandler tmpFrm.adt2.Click, New System.EventHandler(AddressOf AQ_AD.ADAction)
+                AddHandler tmpFrm.adt3.Click, New System.EventHandler(AddressOf AQ_AD.ADAction)
 
-            AddHandler tmpFrm.THelp.Click, New System.EventHandler(AddressOf AQ_AD.ADAction)
+                AddHandler tmpFrm.THelp.Click, New System.EventHandler(AddressOf AQ_AD.ADAction)
+            End If
 
 
             tmpFrm = Nothing

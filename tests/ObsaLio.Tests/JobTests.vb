@@ -28,6 +28,16 @@ Public Class JobTests
                    Assert.Equal(AQ_AD.Url_tj, Tjj.Document.Url.ToString)
                    Assert.StartsWith("http://stats.example/", AQ_AD.Url_tj)
                    Assert.Equal(AQ_GSoHtm.FrmMainName, Program.Forms.FrmMain.Text)
+                   ' The ad refresh fills the ads again but adds no second click handler.
+                   AQ_APPset.AdShower()
+                   Dim key = GetType(ToolStripItem).GetField("ClickEvent", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
+                   Dim events As ComponentModel.EventHandlerList = GetType(ComponentModel.Component).GetProperty("Events", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Program.Forms.FrmMain.adt0)
+                   Assert.Single(events(key).GetInvocationList)
+                   ' An older data file without needup is read to its end.
+                   AQ_AD.AppVer = "0.9"
+                   Assert.True(AQ_AD.CheckAdServer())
+                   Assert.True(AQ_AD.Ad_show)
+                   AQ_AD.AppVer = "1.0" : AQ_AD.CheckAdServer()
                End Sub)
     End Sub
 
