@@ -29,7 +29,7 @@ if [ "$mode" = test ]; then
   # reads the command line (Command()): the runner's holds an nxso:// address, excluding no test.
   cp ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/* "$out/"
   (cd "$out" && timeout 1200 xvfb-run -a mono xunit.console.exe ObsaLio.Tests.dll -noappdomain -parallel none \
-    -nomethod "nxso://txt=abc&ck=001000000&b=1&e=2&") | tee stubs/tests.log
+    -nomethod "nxso://txt=a,bc&ck=001000000&b=1&e=2&") | tee stubs/tests.log
   # Judged by the runner's summary: Mono's WinForms may crash finalizing the forms after it.
   read -r total errors failed < <(grep -oP 'Total: \K\d+|Errors: \K\d+|Failed: \K\d+' stubs/tests.log | tail -3 | xargs)
   echo "$(( ${total:-0} - ${errors:-0} - ${failed:-0} )) passed, $(( ${errors:-0} + ${failed:-0} )) failed"

@@ -89,11 +89,13 @@ Public Class FrmMain
         ' new batch under a divider.
         If M_Set.WebSoTxt.Last <> TSoTxt.Text Then
             Array.Clear(M_Set.WebPdI, 0, M_Set.WebPdI.Length)
-            M_Set.WebSoTxt(M_Set.WebSoTxt.Length - 1) = TSoTxt.Text
             For i As Integer = 0 To M_Set.WebSoTxt.Length() - 2
                 M_Set.WebSoTxt(i) = M_Set.WebSoTxt(i + 1)
             Next
+            M_Set.WebSoTxt(M_Set.WebSoTxt.Length - 1) = TSoTxt.Text
             WebSoRes.Navigate(AQ_APPset.WebSodex & "?keyword=" + HttpUtility.UrlEncode(TSoTxt.Text, Encoding.UTF8))
+            ' Navigation is asynchronous: the script calls wait for the new page.
+            Do Until WebSoRes.ReadyState = WebBrowserReadyState.Complete : Application.DoEvents() : Loop
             WebSoRes.Document.InvokeScript("ClearPn")
             WebSoRes.Document.InvokeScript("SetTitle", New Object() {TSoTxt.Text})
         End If
@@ -132,23 +134,24 @@ Public Class FrmMain
         Dim Co As Integer = Int(UBound(Process.GetProcessesByName(Process.GetCurrentProcess().ProcessName)))
         If Co > 0 Then
             Dim Cmds As String = Command()
-            If Cmds <> "" Then
-                Dim MyArr2 As ArrayList = AQ_RegX.AQRegXList(Cmds, "nxso://txt=(?<txt>[\s\S]*?)&ck=(?<ck>[\d]*?)&b=(?<b>[\d]*?)&e=(?<e>[\d]*?)&", "[txt],[ck],[b],[e]")
-                Dim MyArrX As String() = MyArr2(0).ToString.Split(",")
+            Dim MyArr2 As ArrayList = AQ_RegX.AQRegXList(Cmds, "nxso://txt=(?<txt>[\s\S]*?)&ck=(?<ck>[\d]*?)&b=(?<b>[\d]*?)&e=(?<e>[\d]*?)&", "[ck],[b],[e],[txt]")
+            If MyArr2.Count > 0 Then
+                ' The keyword comes last, so a comma in it stays in it.
+                Dim MyArrX As String() = MyArr2(0).ToString.Split({","c}, 4)
 
                 Dim obj1 As IntPtr
                 ' The running copy's controls are located by window title and by their current
                 ' text, which must still be the designer defaults "hello" and "1111111".
                 obj1 = AQ_CtrO.ExeFindHwnd({"", "WindowsForms10.Window.8.app.0.141b42a_r15_ad1", "WindowsForms10.EDIT.app.0.141b42a_r15_ad1"}, {AQ_GSoHtm.FrmMainName, "", "hello"})
-                AQ_CtrO.ExeDoHwnd("settext", obj1, MyArrX(0))
+                AQ_CtrO.ExeDoHwnd("settext", obj1, MyArrX(3))
                 obj1 = AQ_CtrO.ExeFindHwnd({"", "WindowsForms10.Window.8.app.0.141b42a_r15_ad1", "WindowsForms10.EDIT.app.0.141b42a_r15_ad1"}, {AQ_GSoHtm.FrmMainName, "", "1111111"})
-                AQ_CtrO.ExeDoHwnd("settext", obj1, MyArrX(1))
+                AQ_CtrO.ExeDoHwnd("settext", obj1, MyArrX(0))
                 MsgBox(obj1)
                 ' Clicking the running copy's "ButSetCheck" button makes it apply the engine mask
                 ' just typed into its TxtCheck.
                 obj1 = AQ_CtrO.ExeFindHwnd({"", "WindowsForms10.Window.8.app.0.141b42a_r15_ad1", "WindowsForms10.BUTTON.app.0.141b42a_r15_ad1"}, {AQ_GSoHtm.FrmMainName, "", "ButSetCheck"})
                 AQ_CtrO.ExeDoHwnd("click", obj1, {})
-                If MyArrX(0) <> "" Then
+                If MyArrX(3) <> "" Then
                     obj1 = AQ_CtrO.ExeFindHwnd({"", "WindowsForms10.Window.8.app.0.141b42a_r15_ad1", "WindowsForms10.BUTTON.app.0.141b42a_r15_ad1"}, {AQ_GSoHtm.FrmMainName, "", "SO"})
                     AQ_CtrO.ExeDoHwnd("click", obj1, {})
                 End If
@@ -160,11 +163,12 @@ Public Class FrmMain
             Application.Exit()
         Else
             Dim Cmds As String = Command()
-            If Cmds <> "" Then
-                Dim MyArr2 As ArrayList = AQ_RegX.AQRegXList(Cmds, "nxso://txt=(?<txt>[\s\S]*?)&ck=(?<ck>[\d]*?)&b=(?<b>[\d]*?)&e=(?<e>[\d]*?)&", "[txt],[ck],[b],[e]")
-                Dim MyArrX As String() = MyArr2(0).ToString.Split(",")
-                TSoTxt.Text = MyArrX(0)
-                TxtCheck.Text = MyArrX(1)
+            Dim MyArr2 As ArrayList = AQ_RegX.AQRegXList(Cmds, "nxso://txt=(?<txt>[\s\S]*?)&ck=(?<ck>[\d]*?)&b=(?<b>[\d]*?)&e=(?<e>[\d]*?)&", "[ck],[b],[e],[txt]")
+            If MyArr2.Count > 0 Then
+                ' The keyword comes last, so a comma in it stays in it.
+                Dim MyArrX As String() = MyArr2(0).ToString.Split({","c}, 4)
+                TSoTxt.Text = MyArrX(3)
+                TxtCheck.Text = MyArrX(0)
                 SetCk(TxtCheck.Text)
             End If
         End If
@@ -234,6 +238,7 @@ Public Class FrmMain
     Private Sub TButSo_Click(sender As System.Object, e As System.EventArgs) Handles TButSo.Click
         ' Returns to the results page first if the browser has navigated elsewhere.
         If InStr(WebSoRes.Document.Url.ToString, AQ_APPset.WebSodex) = 0 Then WebSoRes.Navigate(AQ_APPset.WebSodex)
+        Do Until WebSoRes.ReadyState = WebBrowserReadyState.Complete : Application.DoEvents() : Loop
         WebSoRes.Document.InvokeScript("AddSinfo", New Object() {"搜索结果完美呈现："})
         DoTh()
     End Sub

@@ -147,7 +147,7 @@ Public Class JobTests
     Sub Nxso_TakesKeywordAndMaskAndKeepsSetXml()
         Ui.Run(Sub()
                    Ui.Started()
-                   Assert.Equal("abc", Ui.StartKeyword)
+                   Assert.Equal("a,bc", Ui.StartKeyword)
                    Assert.Equal({False, False, True, False, False, False, False, False, False}, Ui.StartMask)
                End Sub)
         ' The program itself, started with the address, keeps set.xml as it was.
@@ -160,9 +160,12 @@ Public Class JobTests
         IO.File.WriteAllText(SetXml, "<ObsaLio><SearchEngine><baidu>False</baidu><sogou>True</sogou><S360>True</S360><google>False</google><googleen>False</googleen><bing>True</bing><bingen>False</bingen><yahoo>True</yahoo><search>False</search></SearchEngine><WebPstep>2</WebPstep><datenumber>" & Format(Now, "yyyyddMM") & "</datenumber><urltimeout>4</urltimeout><dieurltreatway>2</dieurltreatway></ObsaLio>")
         Dim before = IO.File.ReadAllText(SetXml)
         Dim p = Process.Start(New ProcessStartInfo("mono", "ObsaLio.exe ""nxso://txt=abc&ck=101&b=1&e=2&""") With {.WorkingDirectory = dir, .UseShellExecute = False})
+        ' An argument that is no nxso:// address is passed over.
+        Dim q = Process.Start(New ProcessStartInfo("mono", "ObsaLio.exe hello") With {.WorkingDirectory = dir, .UseShellExecute = False})
         Threading.Thread.Sleep(10000) ' long past FrmMain_Load and the config server's first read
         Assert.False(p.HasExited)
-        p.Kill()
+        Assert.False(q.HasExited)
+        p.Kill() : q.Kill()
         Assert.Equal(before, IO.File.ReadAllText(SetXml))
     End Sub
 End Class
