@@ -55,9 +55,9 @@ Public Class AQGetTureUrl
 
                     For waynum As Int16 = 0 To tmpwaylist.Length - 1
                         stopwatch.Start()
-                        Dim RRR As String = ""
-                        ' The event gets RRR, the URL returned by the check, not au.
-                        Dim tmpbool As Boolean = AQ_NetG.CheckWebState(tmpwaylist(waynum), au, M_Set.UrlTimeOUT * 1000, RRR)
+                        Dim RealUrl As String = ""
+                        ' The event gets RealUrl, the URL returned by the check, not au.
+                        Dim tmpbool As Boolean = AQ_NetG.CheckWebState(tmpwaylist(waynum), au, M_Set.UrlTimeOUT * 1000, RealUrl)
 
                         stopwatch.Stop()
                         Dim timeOK As Int32 = CInt(stopwatch.ElapsedMilliseconds)
@@ -78,7 +78,7 @@ Public Class AQGetTureUrl
 
                             '超时过滤
                             If tmpbool Then
-                                RaiseEvent ThDoIng(tmpStime & "-", WebS, RRR, tt, ai)
+                                RaiseEvent ThDoIng(tmpStime & "-", WebS, RealUrl, tt, ai)
                             End If
 
                         Else
@@ -88,7 +88,7 @@ Public Class AQGetTureUrl
                             End If
 
                             '超时显示为死链
-                            RaiseEvent ThDoIng(tmpStime & "-", WebS, RRR, ttmp, ai)
+                            RaiseEvent ThDoIng(tmpStime & "-", WebS, RealUrl, ttmp, ai)
                         End If
                     Next
 

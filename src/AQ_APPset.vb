@@ -24,27 +24,27 @@ Module AQ_APPset
 
         ' WebTjj is the browser control created and named in ADLoad, so this runs only after
         ' ADLoad.
-        Dim tmpt0 As WebBrowser = FrmMain.Controls("WebTjj")
-        tmpt0.Navigate(AQ_AD.Url_tj)
+        Dim WebTjj As WebBrowser = FrmMain.Controls("WebTjj")
+        WebTjj.Navigate(AQ_AD.Url_tj)
         ' The stamp is year, then day, then month, so it changes once a day and is compared as a
         ' number, not as a date.
-        Dim tmpsi As Integer = Format(Now(), "yyyyddMM")
-        Dim tmpii As Integer = 0
+        Dim TodayNumber As Integer = Format(Now(), "yyyyddMM")
+        Dim SavedNumber As Integer = 0
 
-        ' If the node is missing or unreadable, today's stamp is written but tmpii stays 0, so the
-        ' daily notice still shows on a first run.
+        ' If the node is missing or unreadable, today's stamp is written but SavedNumber stays 0, so
+        ' the daily notice still shows on a first run.
         Try
-            tmpii = XmlHH.XMLHelper.GetXmlNodeByXpath(M_Set.SetFile, M_Set.RootxPath & "/datenumber").InnerText
+            SavedNumber = XmlHH.XMLHelper.GetXmlNodeByXpath(M_Set.SetFile, M_Set.RootxPath & "/datenumber").InnerText
         Catch ex As Exception
 
-            XmlHH.XMLHelper.CreateOrUpdateXmlNodeByXPath(M_Set.SetFile, M_Set.RootxPath, "datenumber", tmpsi)
+            XmlHH.XMLHelper.CreateOrUpdateXmlNodeByXPath(M_Set.SetFile, M_Set.RootxPath, "datenumber", TodayNumber)
 
         End Try
         ' The notice pops up only when the stored stamp differs from today's, so at most once per
         ' day while the settings file keeps it.
-        If tmpsi <> tmpii Then
+        If TodayNumber <> SavedNumber Then
             AQ_AD.LoadPopMsg(FrmMain)
-            XmlHH.XMLHelper.CreateOrUpdateXmlNodeByXPath(M_Set.SetFile, M_Set.RootxPath, "datenumber", tmpsi)
+            XmlHH.XMLHelper.CreateOrUpdateXmlNodeByXPath(M_Set.SetFile, M_Set.RootxPath, "datenumber", TodayNumber)
 
         End If
 
@@ -98,8 +98,8 @@ Module AQ_APPset
             Dim frm As Form = CType(Sender, Form)
             frm.Text = "Nx搜索能手（聚合9种搜索引擎;过滤广告;检测打开速度;自适应剔除死链）"
             ''导航统计器建立！
-            Dim tmpt0 As New WebBrowser
-            With tmpt0
+            Dim WebTjj As New WebBrowser
+            With WebTjj
                 .Name = "WebTjj"
                 .ScriptErrorsSuppressed = True
                 .BringToFront()
@@ -108,7 +108,7 @@ Module AQ_APPset
                 .Left = 10
                 .Top = 10
             End With
-            frm.Controls.Add(tmpt0)
+            frm.Controls.Add(WebTjj)
 
         Catch ex As Exception
 
@@ -141,9 +141,9 @@ Module AQ_APPset
                 Try
                     ''再加载
                     ' '先检查服务器可用性
-                    Dim blo As Boolean = AQ_AD.CheckAdServer
+                    Dim ServerOk As Boolean = AQ_AD.CheckAdServer
                     ' With no reachable ad server the process exits.
-                    If blo = False Then
+                    If ServerOk = False Then
                         MsgBox("尊贵的用户您好：" & vbCrLf & "我们的服务依赖于网络" & vbCrLf & "很可惜的是" & vbCrLf & "你的网络或我们的服务器出现了故障" & vbCrLf & "我们只能暂别这美好。")
                         System.Environment.Exit(0)
                     End If

@@ -76,9 +76,9 @@ Module AQ_RegX
                             ' RegTxtFun can read other groups from it.
                             Dim va() As Object = strRule.Split(",")
                             Dim ori As String = mm.Groups(strCom).Value
-                            Dim latel = va.Length
-                            ReDim Preserve va(latel)
-                            va(latel) = mm
+                            Dim ArgCount = va.Length
+                            ReDim Preserve va(ArgCount)
+                            va(ArgCount) = mm
                             Dim outs As String = RegTxtFun(ori, va)
                             ' Replaces every occurrence of this placeholder in the template.
                             liss = liss.Replace("[" & RS_Arr(tii) & "]", outs)

@@ -58,8 +58,8 @@ Public Class FrmMain
 
     Sub DoTh()
         If TSoTxt.Text = "" Then Exit Sub
-        Dim fjReclass As String = AQ_AD.GetRandLine(AQ_AD.Url_ad_txt, "ADFG")
-        LoadSoTxt(fjReclass)
+        Dim fengeAD As String = AQ_AD.GetRandLine(AQ_AD.Url_ad_txt, "ADFG")
+        LoadSoTxt(fengeAD)
         Dim i As Integer = 1
         For i = 0 To M_Set.THI Step 1
             If M_Set.WebSoSet(i) = True Then
@@ -129,31 +129,31 @@ Public Class FrmMain
         WebSoRes.ScriptErrorsSuppressed = True
         AQ_APPset.ADLoad(sender, e) : ReSi()
         M_Set.LoadSetXML()
-        ' UBound is one less than the count of processes with this name, so Co > 0 means another
-        ' copy is already running.
-        Dim Co As Integer = Int(UBound(Process.GetProcessesByName(Process.GetCurrentProcess().ProcessName)))
-        If Co > 0 Then
+        ' UBound is one less than the count of processes with this name, so OtherCopies > 0 means
+        ' another copy is already running.
+        Dim OtherCopies As Integer = Int(UBound(Process.GetProcessesByName(Process.GetCurrentProcess().ProcessName)))
+        If OtherCopies > 0 Then
             Dim Cmds As String = Command()
-            Dim MyArr2 As ArrayList = AQ_RegX.AQRegXList(Cmds, "nxso://txt=(?<txt>[\s\S]*?)&ck=(?<ck>[\d]*?)&b=(?<b>[\d]*?)&e=(?<e>[\d]*?)&", "[ck],[b],[e],[txt]")
-            If MyArr2.Count > 0 Then
+            Dim NxsoMatches As ArrayList = AQ_RegX.AQRegXList(Cmds, "nxso://txt=(?<txt>[\s\S]*?)&ck=(?<ck>[\d]*?)&b=(?<b>[\d]*?)&e=(?<e>[\d]*?)&", "[ck],[b],[e],[txt]")
+            If NxsoMatches.Count > 0 Then
                 ' The keyword comes last, so a comma in it stays in it.
-                Dim MyArrX As String() = MyArr2(0).ToString.Split({","c}, 4)
+                Dim NxsoFields As String() = NxsoMatches(0).ToString.Split({","c}, 4)
 
-                Dim obj1 As IntPtr
+                Dim Hwnd As IntPtr
                 ' The running copy's controls are located by window title and by their current
                 ' text, which must still be the designer defaults "hello" and "1111111".
-                obj1 = AQ_CtrO.ExeFindHwnd({"", "WindowsForms10.Window.8.app.0.141b42a_r15_ad1", "WindowsForms10.EDIT.app.0.141b42a_r15_ad1"}, {AQ_GSoHtm.FrmMainName, "", "hello"})
-                AQ_CtrO.ExeDoHwnd("settext", obj1, MyArrX(3))
-                obj1 = AQ_CtrO.ExeFindHwnd({"", "WindowsForms10.Window.8.app.0.141b42a_r15_ad1", "WindowsForms10.EDIT.app.0.141b42a_r15_ad1"}, {AQ_GSoHtm.FrmMainName, "", "1111111"})
-                AQ_CtrO.ExeDoHwnd("settext", obj1, MyArrX(0))
-                MsgBox(obj1)
+                Hwnd = AQ_CtrO.ExeFindHwnd({"", "WindowsForms10.Window.8.app.0.141b42a_r15_ad1", "WindowsForms10.EDIT.app.0.141b42a_r15_ad1"}, {AQ_GSoHtm.FrmMainName, "", "hello"})
+                AQ_CtrO.ExeDoHwnd("settext", Hwnd, NxsoFields(3))
+                Hwnd = AQ_CtrO.ExeFindHwnd({"", "WindowsForms10.Window.8.app.0.141b42a_r15_ad1", "WindowsForms10.EDIT.app.0.141b42a_r15_ad1"}, {AQ_GSoHtm.FrmMainName, "", "1111111"})
+                AQ_CtrO.ExeDoHwnd("settext", Hwnd, NxsoFields(0))
+                MsgBox(Hwnd)
                 ' Clicking the running copy's "ButSetCheck" button makes it apply the engine mask
                 ' just typed into its TxtCheck.
-                obj1 = AQ_CtrO.ExeFindHwnd({"", "WindowsForms10.Window.8.app.0.141b42a_r15_ad1", "WindowsForms10.BUTTON.app.0.141b42a_r15_ad1"}, {AQ_GSoHtm.FrmMainName, "", "ButSetCheck"})
-                AQ_CtrO.ExeDoHwnd("click", obj1, {})
-                If MyArrX(3) <> "" Then
-                    obj1 = AQ_CtrO.ExeFindHwnd({"", "WindowsForms10.Window.8.app.0.141b42a_r15_ad1", "WindowsForms10.BUTTON.app.0.141b42a_r15_ad1"}, {AQ_GSoHtm.FrmMainName, "", "SO"})
-                    AQ_CtrO.ExeDoHwnd("click", obj1, {})
+                Hwnd = AQ_CtrO.ExeFindHwnd({"", "WindowsForms10.Window.8.app.0.141b42a_r15_ad1", "WindowsForms10.BUTTON.app.0.141b42a_r15_ad1"}, {AQ_GSoHtm.FrmMainName, "", "ButSetCheck"})
+                AQ_CtrO.ExeDoHwnd("click", Hwnd, {})
+                If NxsoFields(3) <> "" Then
+                    Hwnd = AQ_CtrO.ExeFindHwnd({"", "WindowsForms10.Window.8.app.0.141b42a_r15_ad1", "WindowsForms10.BUTTON.app.0.141b42a_r15_ad1"}, {AQ_GSoHtm.FrmMainName, "", "SO"})
+                    AQ_CtrO.ExeDoHwnd("click", Hwnd, {})
                 End If
 
 
@@ -163,12 +163,12 @@ Public Class FrmMain
             Application.Exit()
         Else
             Dim Cmds As String = Command()
-            Dim MyArr2 As ArrayList = AQ_RegX.AQRegXList(Cmds, "nxso://txt=(?<txt>[\s\S]*?)&ck=(?<ck>[\d]*?)&b=(?<b>[\d]*?)&e=(?<e>[\d]*?)&", "[ck],[b],[e],[txt]")
-            If MyArr2.Count > 0 Then
+            Dim NxsoMatches As ArrayList = AQ_RegX.AQRegXList(Cmds, "nxso://txt=(?<txt>[\s\S]*?)&ck=(?<ck>[\d]*?)&b=(?<b>[\d]*?)&e=(?<e>[\d]*?)&", "[ck],[b],[e],[txt]")
+            If NxsoMatches.Count > 0 Then
                 ' The keyword comes last, so a comma in it stays in it.
-                Dim MyArrX As String() = MyArr2(0).ToString.Split({","c}, 4)
-                TSoTxt.Text = MyArrX(3)
-                TxtCheck.Text = MyArrX(0)
+                Dim NxsoFields As String() = NxsoMatches(0).ToString.Split({","c}, 4)
+                TSoTxt.Text = NxsoFields(3)
+                TxtCheck.Text = NxsoFields(0)
                 SetCk(TxtCheck.Text)
             End If
         End If
