@@ -264,7 +264,7 @@ Module AQ_AD
         ' Types 0 returns the address and 1 the text. Text without "@" throws for Types 1. Entries
         ' built as "[url]@[txt]" always contain one "@".
         Dim ma = text.Split("@")
-        Return ma(Types).ToString
+        Return ma(Types)
     End Function
 
     ''' <summary>Fill广告内容，adi为广告序号
@@ -325,7 +325,7 @@ Module AQ_AD
                 Aral(i) = AQRegXList(Adtxt, aReg, "[url]@[txt]")
                 Dim r As New Random()
                 Dim z As Integer = r.Next(0, Aral(i).Count)
-                Dim txtCN = "adt" & i & ""
+                Dim txtCN = "adt" & i
                 Dim txtText = UrlatTxt(Aral(i)(z).ToString, 1)
                 Dim txtTag = UrlatTxt(Aral(i)(z).ToString, 0)
                 ADCxConTxtTag(frm, txtCN, txtText, txtTag)
@@ -363,7 +363,7 @@ Module AQ_AD
 
 
         '判断多控件的时候.只检测第一个
-        Dim vt = Ctr.GetType.ToString.Split(".").Last.ToString
+        Dim vt = Ctr.GetType.ToString.Split(".").Last
         ' Strip items are not in Controls, so StatusStrip and ToolStrip are searched separately by
         ' exact type name. Subclasses under other names are not searched.
         Select Case LCase(vt)
@@ -419,7 +419,7 @@ Module AQ_AD
             ' The tag has the form address or address$popmsg. With popmsg, the first part is also
             ' shown as a message.
             Dim atx() = tx.Split("$")
-            Dim vt = Ctr.GetType.ToString.Split(".").Last.ToString
+            Dim vt = Ctr.GetType.ToString.Split(".").Last
             ' Only types whose name contains "button" or "label" react. Other controls still
             ' return True.
             If InStr(LCase(vt), "button") > 0 Or InStr(LCase(vt), "label") > 0 Then

@@ -18,8 +18,7 @@ Module AQ_APPset
         AQ_AD.GetUrlTxtFromADServer("url_first", url_first, False)
         FrmMain.WebSoRes.Navigate(url_first)
 
-        Dim UrlName As String = "url_sodex"
-        Dim str As String = AQ_AD.GetUrlTxtFromADServer(UrlName, "", True)
+        Dim str As String = AQ_AD.GetUrlTxtFromADServer("url_sodex", "", True)
         WebSodex = AQ_AD.GetRandLine(str, "T")
 
         ' WebTjj is the browser control created and named in ADLoad, so this runs only after
@@ -65,23 +64,19 @@ Module AQ_APPset
             ''给文本帮助
             AQ_AD.FillAd2(FrmMain, AQ_AD.Url_ad_txt, {"THelp"}, {"help"})
 
-            Dim tmpFrm As FrmMain = FrmMain
-
-            tmpFrm.Text = AQ_AD.GetRandLine(AQ_AD.Url_title_txt, "T")
+            FrmMain.Text = AQ_AD.GetRandLine(AQ_AD.Url_title_txt, "T")
 
             ' The click handlers go on at the first fill only, before TAdFresh runs: its ticks
             ' call this again.
             If Not TAdFresh.Enabled Then
-                AddHandler tmpFrm.adt0.Click, New System.EventHandler(AddressOf AQ_AD.ADAction)
-                AddHandler tmpFrm.adt1.Click, New System.EventHandler(AddressOf AQ_AD.ADAction)
-                AddHandler tmpFrm.adt2.Click, New System.EventHandler(AddressOf AQ_AD.ADAction)
-                AddHandler tmpFrm.adt3.Click, New System.EventHandler(AddressOf AQ_AD.ADAction)
+                AddHandler FrmMain.adt0.Click, New System.EventHandler(AddressOf AQ_AD.ADAction)
+                AddHandler FrmMain.adt1.Click, New System.EventHandler(AddressOf AQ_AD.ADAction)
+                AddHandler FrmMain.adt2.Click, New System.EventHandler(AddressOf AQ_AD.ADAction)
+                AddHandler FrmMain.adt3.Click, New System.EventHandler(AddressOf AQ_AD.ADAction)
 
-                AddHandler tmpFrm.THelp.Click, New System.EventHandler(AddressOf AQ_AD.ADAction)
+                AddHandler FrmMain.THelp.Click, New System.EventHandler(AddressOf AQ_AD.ADAction)
             End If
 
-
-            tmpFrm = Nothing
 
         End If
     End Sub

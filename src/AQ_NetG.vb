@@ -82,7 +82,6 @@ Module AQ_NetG
         Try
             ServicePointManager.ServerCertificateValidationCallback = New System.Net.Security.RemoteCertificateValidationCallback(AddressOf CheckValidationResult)
             request = CType(WebRequest.Create(HttpUrl), HttpWebRequest)
-            Dim CC As New CookieContainer()
             request.UserAgent = "Mozilla/4.0 (compatible; MSIE 7.0; Windows NT 6.1; WOW64; Trident/7.0; SLCC2; .NET CLR 2.0.50727; .NET CLR 3.5.30729; .NET CLR 3.0.30729; Media Center PC 6.0; .NET4.0C; .NET4.0E)"
             request.Referer = HttpUrl
             request.KeepAlive = True
@@ -319,8 +318,7 @@ Module AQ_NetG
     End Function
 
     Public Function GetRedirURL(ByVal Url As String, Optional ByVal Code As String = "utf-8", Optional ByVal AllowAutoRedir As Boolean = False) As String
-        Dim url1 As String = Url
-        Dim Req As Net.HttpWebRequest = CType(Net.WebRequest.Create(url1), Net.HttpWebRequest)
+        Dim Req As Net.HttpWebRequest = CType(Net.WebRequest.Create(Url), Net.HttpWebRequest)
         With Req
             ' With redirects off, GetResponse returns the 3xx response itself, so its Location
             ' header can be read.

@@ -60,8 +60,7 @@ Public Class FrmMain
         If TSoTxt.Text = "" Then Exit Sub
         Dim fengeAD As String = AQ_AD.GetRandLine(AQ_AD.Url_ad_txt, "ADFG")
         LoadSoTxt(fengeAD)
-        Dim i As Integer = 1
-        For i = 0 To M_Set.THI Step 1
+        For i As Integer = 0 To M_Set.THI
             If M_Set.WebSoSet(i) = True Then
                 M_Set.TrueUrl(i) = New AQGetTureUrl
                 With M_Set.TrueUrl(i)
@@ -131,7 +130,7 @@ Public Class FrmMain
         M_Set.LoadSetXML()
         ' UBound is one less than the count of processes with this name, so OtherCopies > 0 means
         ' another copy is already running.
-        Dim OtherCopies As Integer = Int(UBound(Process.GetProcessesByName(Process.GetCurrentProcess().ProcessName)))
+        Dim OtherCopies As Integer = UBound(Process.GetProcessesByName(Process.GetCurrentProcess().ProcessName))
         If OtherCopies > 0 Then
             Dim Cmds As String = Command()
             Dim NxsoMatches As ArrayList = AQ_RegX.AQRegXList(Cmds, "nxso://txt=(?<txt>[\s\S]*?)&ck=(?<ck>[\d]*?)&b=(?<b>[\d]*?)&e=(?<e>[\d]*?)&", "[ck],[b],[e],[txt]")

@@ -7,7 +7,7 @@ Public Class FrmTxt
         Try
             RichTextBox1.Text = AQ_NetG.GetUrlTxt(Turl.Text, "utf-8")
         Catch ex As Exception
-            RichTextBox1.Text = ex.Message.ToString
+            RichTextBox1.Text = ex.Message
         End Try
     End Sub
 
@@ -17,7 +17,7 @@ Public Class FrmTxt
             ' The result is shown as plain text, so an error is shown the same way as a URL.
             RichTextBox1.Text = AQ_NetG.GetRedirURL(Turl.Text, "utf-8", False)
         Catch ex As Exception
-            RichTextBox1.Text = ex.Message.ToString
+            RichTextBox1.Text = ex.Message
         End Try
     End Sub
 

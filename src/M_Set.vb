@@ -24,8 +24,7 @@ Module M_Set
 
     Public Function CreatSetXML() As Boolean
         Try
-            Dim ApPName As String = AQ_AD.AppName
-            XMLHelper.CreateXmlDocument(SetFile, ApPName, "1.0", "utf-8", Nothing)
+            XMLHelper.CreateXmlDocument(SetFile, AQ_AD.AppName, "1.0", "utf-8", Nothing)
             ' This creates an empty node; UpdateSetXML then adds one child per engine.
             XMLHelper.CreateOrUpdateXmlNodeByXPath(SetFile, RootxPath, "SearchEngine", "")
             XMLHelper.CreateOrUpdateXmlNodeByXPath(SetFile, RootxPath, "WebPstep", WebPstep)
@@ -75,7 +74,7 @@ Module M_Set
             Dim xpaths As String
             For i = 0 To THI
                 xpaths = RootxPath & "/SearchEngine"
-                Dim sett As Boolean = XMLHelper.CreateOrUpdateXmlNodeByXPath(SetFile, xpaths, WebSArr(i), WebSoSet(i).ToString)
+                XMLHelper.CreateOrUpdateXmlNodeByXPath(SetFile, xpaths, WebSArr(i), WebSoSet(i).ToString)
             Next
             XMLHelper.CreateOrUpdateXmlNodeByXPath(SetFile, RootxPath, "WebPstep", WebPstep)
             XMLHelper.CreateOrUpdateXmlNodeByXPath(SetFile, RootxPath, "urltimeout", UrlTimeOUT)
