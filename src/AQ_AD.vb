@@ -287,7 +287,7 @@ Module AQ_AD
                 Next
             End If
             Dim Aral(adi) As ArrayList
-            For i As Integer = 0 To adi - 1 Step +1
+            For i As Integer = 0 To adi - 1
                 ' The [^#] before the prefix skips lines commented with #. It also needs one
                 ' preceding character, so an entry at the very start of the text never matches.
                 Dim aReg = "[^#]" & CtrNameAds(i) & "(?<url>[^@\n\r]*)@?(?<txt>[^\n\r]*)[\n\r]??"
@@ -320,7 +320,7 @@ Module AQ_AD
             Dim Aral(AdI) As ArrayList
             ' Aral holds AdI + 1 slots, so indexes 0 through AdI are filled. For AdI = 2 this
             ' fills adt0, adt1 and adt2.
-            For i As Integer = 0 To Aral.Count - 1 Step +1
+            For i As Integer = 0 To Aral.Count - 1
                 Dim aReg = "[^#]ad" & i & "(?<url>[^@\n\r]*)@?(?<txt>[^\n\r]*)[\n\r]??"
                 Aral(i) = AQRegXList(Adtxt, aReg, "[url]@[txt]")
                 Dim r As New Random()

@@ -226,7 +226,7 @@ Public Class FrmMain
     End Sub
 
 
-    Private Sub ToolStripButton4_Click(sender As System.Object, e As System.EventArgs) Handles TExit.Click
+    Private Sub TExit_Click(sender As System.Object, e As System.EventArgs) Handles TExit.Click
         System.Environment.Exit(0)
     End Sub
 
